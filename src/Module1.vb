@@ -407,7 +407,7 @@ Module Module1
         Form1.new_dmg2_v = 0
 
         Form1.old_as_v = 0
-        Form1.old1_aps_v = 0
+        Form1.old_aps1_v = 0
         Form1.old1_att_v = 0
         Form1.old1_cd_v = 0
         Form1.old1_cr_v = 0
