@@ -54,7 +54,7 @@ Module Module1
         End If
 
         '第一部分处理APS: 先看情况是招式还是被动,然后对相应的表面和背景部分相应处理
-        Select Case Form1.Tab_DH_Item.SelectedIndex Or Form1.Tab_BB_item.SelectedIndex Or Form1.Tab_MK_Item.SelectedIndex Or Form1.Tab_WD_Item.SelectedIndex Or Form1.Tab_WZ_Item.SelectedIndex
+        Select Case Choose(Form1.Tab_Char_Select.SelectedIndex + 1, Form1.Tab_DH_Item.SelectedIndex, Form1.Tab_BB_item.SelectedIndex, Form1.Tab_MK_Item.SelectedIndex, Form1.Tab_WD_Item.SelectedIndex, Form1.Tab_WZ_Item.SelectedIndex)
             Case 0 '如果是招式
 
                 If Form1.old_aps_v <> 0 And Form1.new_aps_v <> 0 Then '同时要求新老APS都不能为0
@@ -314,8 +314,8 @@ Module Module1
             Form1.EH_SK.Text = Format((cal_new_sk_odmg - 1) * 100, "#.##")
             Form1.EH_DPH.Text = Format((dph_rough * cal_new_sk_odmg), "#.##")
             ' This reads the rounded EH_DPH text back, so dps_after_eh is built on a DPH already
-            ' cut to two decimals.
-            dps_after_eh = Form1.EH_DPH.Text * (1 + cal_new_sk_ocd / 100 * cal_new_sk_ocr / 100) * (1 + Form1.Ori_ATT.Text / 100) * Form1.Ori_APS.Text
+            ' cut to two decimals. A DPH of 0 shows as a blank box, which Val reads as 0.
+            dps_after_eh = Val(Form1.EH_DPH.Text) * (1 + cal_new_sk_ocd / 100 * cal_new_sk_ocr / 100) * (1 + Form1.Ori_ATT.Text / 100) * Form1.Ori_APS.Text
             Form1.EH_DPS.Text = Format(dps_after_eh, "#.##")
             Form1.EH_ATT.Text = Form1.Ori_ATT.Text
             Form1.EH_APS.Text = Form1.Ori_APS.Text

@@ -61,6 +61,10 @@ Public Class FormTests
         f.Tab_DH_Item.SelectedIndex = 1
         f.old_aps1_box.Text = "1.2" : f.new_as_box.Text = "9"
         Assert.Equal("1.61", Calculated(f).New_APS.Text)
+        ' Another class's item page left on other gear does not count for the class chosen now.
+        f.Tab_Char_Select.SelectedIndex = 1
+        f.old_aps_box.Text = "1.2" : f.new_aps_box.Text = "1.4"
+        Assert.Equal("1.75", Calculated(f).New_APS.Text)
     End Sub
 
     <Fact> Sub ItemPageChangeResetsItem()
@@ -82,6 +86,10 @@ Public Class FormTests
         Assert.Equal({"2000", "12000", ""}, {f.New_DPH.Text, f.New_DPS.Text, f.PN_DPS.Text})
         f.menu_skill_hp.PerformClick()
         Assert.Equal({"1666.67", "10000"}, {f.New_DPH.Text, f.New_DPS.Text})
+        ' In skill mode a base DPH of 0 shows blank boxes instead of failing.
+        f.Ori_APS.Text = "0"
+        f.menu_skill_hp.PerformClick()
+        Assert.Equal({"", ""}, {f.EH_DPH.Text, f.EH_DPS.Text})
     End Sub
 
     ' Skill mode with one class page and its ticked skills.
