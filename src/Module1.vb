@@ -41,8 +41,6 @@ Module Module1
         '地:装备速度、属性、爆伤，能量获取 V
         '天: APS 天 地 巨人 王冠， 切换 乱舞 节能 V
 
-        Dim skillcheck As Double '指示目前处于的class具有的特殊技能，
-
         cal_new_dph = 0 '注意DPH前的负号是事先放到背景里的，其实是正的
 
         '如果文字框有空白，那么给他个0
